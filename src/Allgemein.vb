@@ -455,6 +455,19 @@ Module Allgemein
 
     End Sub
 
+    ''' <summary>
+    ''' Widens the list of the sender ComboBox to its widest item, so that long names can be read.
+    ''' </summary>
+    Public Sub ComboxWidth(sender As Object, e As EventArgs)
+        Dim cbo As ComboBox = CType(sender, ComboBox)
+        Dim vwidth As Integer = cbo.Width
+
+        For Each item As Object In cbo.Items
+            vwidth = Math.Max(vwidth, TextRenderer.MeasureText(cbo.GetItemText(item), cbo.Font).Width + SystemInformation.VerticalScrollBarWidth)
+        Next
+        cbo.DropDownWidth = vwidth
+    End Sub
+
 End Module
 Public Class Class_Allgemein
 

@@ -88,9 +88,8 @@ Public Class Class_PrinterInstall
                             dt_PrinterPort.Rows.Add(dr)
                         End If
                     Next
+                    regkeys.Close()
                 End If
-
-                regkeys.Close()
 
             End If
 
@@ -186,10 +185,9 @@ Public Class Class_PrinterInstall
 
                         End If
                     Next
+                    regkeys.Close()
 
                 End If
-
-                regkeys.Close()
 
 
             End If
@@ -1055,6 +1053,124 @@ l_exit:
         End Try
 
 l_exit:
+
+    End Function
+
+    ''' <summary>
+    ''' Creates a standard TCP/IP port on vComputer as Install does: port number 9100, SNMP off.
+    ''' </summary>
+    Public Function port_add(xport As String, xip As String) As Boolean
+        port_add = False
+
+        status_show("Port hinzufügen ...", False)
+
+        Try
+            Dim oWMIservice As Object
+            Try
+                oWMIservice = GetObject("winmgmts:\\" & vComputer)
+            Catch ex As Exception
+                status_fehler_show("Auf den Computer '" & vComputer & "' kann nicht zugegriffen werden (WMI).", True)
+                Exit Function
+            End Try
+
+            Dim objprinterport As Object
+            objprinterport = oWMIservice.Get("Win32_TCPIPPrinterPort").SpawnInstance_()
+            objprinterport.Name = xport
+            objprinterport.HostAddress = xip
+            objprinterport.PortNumber = 9100
+            objprinterport.SNMPEnabled = False
+            objprinterport.SNMPDevIndex = 1
+            objprinterport.SNMPCommunity = "public"
+            objprinterport.Protocol = 1
+            ' Create-only, so an existing port of the same name is not overwritten.
+            objprinterport.Put_(2)
+
+            status_show("Das Port '" & xport & "' wurde hinzugefügt.", False)
+            port_add = True
+
+        Catch ex As Exception
+            status_fehler_show("Das Port '" & xport & "' konnte nicht hinzugefügt werden (" & Err.Description & ").", True)
+        End Try
+
+    End Function
+
+    Public Function port_delete(xport As String) As Boolean
+        port_delete = False
+
+        status_show("Port löschen ...", False)
+
+        Try
+            Dim oWMIservice As Object
+            Try
+                oWMIservice = GetObject("winmgmts:\\" & vComputer)
+            Catch ex As Exception
+                status_fehler_show("Auf den Computer '" & vComputer & "' kann nicht zugegriffen werden (WMI).", True)
+                Exit Function
+            End Try
+
+            oWMIservice.Get("Win32_TCPIPPrinterPort.Name='" & wql_escape(xport) & "'").Delete_()
+
+            status_show("Das Port '" & xport & "' wurde gelöscht.", False)
+            port_delete = True
+
+        Catch ex As Exception
+            status_fehler_show("Das Port '" & xport & "' konnte nicht gelöscht werden (" & Err.Description & ").", True)
+        End Try
+
+    End Function
+
+    Public Function printer_rename(xprintername As String, xprintername_new As String) As Boolean
+        printer_rename = False
+
+        status_show("Drucker umbenennen ...", False)
+
+        Try
+            Dim oWMIservice As Object
+            Try
+                oWMIservice = GetObject("winmgmts:\\" & vComputer)
+            Catch ex As Exception
+                status_fehler_show("Auf den Computer '" & vComputer & "' kann nicht zugegriffen werden (WMI).", True)
+                Exit Function
+            End Try
+
+            Dim lngReturn As Integer
+            lngReturn = oWMIservice.Get("Win32_Printer.DeviceID='" & wql_escape(xprintername) & "'").RenamePrinter(xprintername_new)
+            If Not lngReturn = 0 Then
+                status_fehler_show("Der Drucker '" & xprintername & "' konnte nicht umbenannt werden (Result: " & lngReturn & ").", True)
+                Exit Function
+            End If
+
+            status_show("Der Drucker '" & xprintername & "' heißt jetzt '" & xprintername_new & "'.", False)
+            printer_rename = True
+
+        Catch ex As Exception
+            status_fehler_show("Der Drucker '" & xprintername & "' konnte nicht umbenannt werden (" & Err.Description & ").", True)
+        End Try
+
+    End Function
+
+    Public Function printer_delete(xprintername As String) As Boolean
+        printer_delete = False
+
+        status_show("Drucker löschen ...", False)
+
+        Try
+            Dim oWMIservice As Object
+            Try
+                oWMIservice = GetObject("winmgmts:\\" & vComputer)
+            Catch ex As Exception
+                status_fehler_show("Auf den Computer '" & vComputer & "' kann nicht zugegriffen werden (WMI).", True)
+                Exit Function
+            End Try
+
+            oWMIservice.Get("Win32_Printer.DeviceID='" & wql_escape(xprintername) & "'").Delete_()
+
+            status_show("Der Drucker '" & xprintername & "' wurde gelöscht.", False)
+            printer_delete = True
+
+        Catch ex As Exception
+            status_fehler_show("Der Drucker '" & xprintername & "' konnte nicht gelöscht werden (" & Err.Description & ").", True)
+        End Try
 
     End Function
 
