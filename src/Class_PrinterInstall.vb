@@ -1064,15 +1064,10 @@ l_exit:
 
         status_show("Port hinzufügen ...", False)
 
-        Try
-            Dim oWMIservice As Object
-            Try
-                oWMIservice = GetObject("winmgmts:\\" & vComputer)
-            Catch ex As Exception
-                status_fehler_show("Auf den Computer '" & vComputer & "' kann nicht zugegriffen werden (WMI).", True)
-                Exit Function
-            End Try
+        Dim oWMIservice As Object = wmi_service()
+        If oWMIservice Is Nothing Then Exit Function
 
+        Try
             Dim objprinterport As Object
             objprinterport = oWMIservice.Get("Win32_TCPIPPrinterPort").SpawnInstance_()
             objprinterport.Name = xport
@@ -1099,15 +1094,10 @@ l_exit:
 
         status_show("Port löschen ...", False)
 
-        Try
-            Dim oWMIservice As Object
-            Try
-                oWMIservice = GetObject("winmgmts:\\" & vComputer)
-            Catch ex As Exception
-                status_fehler_show("Auf den Computer '" & vComputer & "' kann nicht zugegriffen werden (WMI).", True)
-                Exit Function
-            End Try
+        Dim oWMIservice As Object = wmi_service()
+        If oWMIservice Is Nothing Then Exit Function
 
+        Try
             oWMIservice.Get("Win32_TCPIPPrinterPort.Name='" & wql_escape(xport) & "'").Delete_()
 
             status_show("Das Port '" & xport & "' wurde gelöscht.", False)
@@ -1124,15 +1114,10 @@ l_exit:
 
         status_show("Drucker umbenennen ...", False)
 
-        Try
-            Dim oWMIservice As Object
-            Try
-                oWMIservice = GetObject("winmgmts:\\" & vComputer)
-            Catch ex As Exception
-                status_fehler_show("Auf den Computer '" & vComputer & "' kann nicht zugegriffen werden (WMI).", True)
-                Exit Function
-            End Try
+        Dim oWMIservice As Object = wmi_service()
+        If oWMIservice Is Nothing Then Exit Function
 
+        Try
             Dim lngReturn As Integer
             lngReturn = oWMIservice.Get("Win32_Printer.DeviceID='" & wql_escape(xprintername) & "'").RenamePrinter(xprintername_new)
             If Not lngReturn = 0 Then
@@ -1154,15 +1139,10 @@ l_exit:
 
         status_show("Drucker löschen ...", False)
 
-        Try
-            Dim oWMIservice As Object
-            Try
-                oWMIservice = GetObject("winmgmts:\\" & vComputer)
-            Catch ex As Exception
-                status_fehler_show("Auf den Computer '" & vComputer & "' kann nicht zugegriffen werden (WMI).", True)
-                Exit Function
-            End Try
+        Dim oWMIservice As Object = wmi_service()
+        If oWMIservice Is Nothing Then Exit Function
 
+        Try
             oWMIservice.Get("Win32_Printer.DeviceID='" & wql_escape(xprintername) & "'").Delete_()
 
             status_show("Der Drucker '" & xprintername & "' wurde gelöscht.", False)
@@ -1172,6 +1152,19 @@ l_exit:
             status_fehler_show("Der Drucker '" & xprintername & "' konnte nicht gelöscht werden (" & Err.Description & ").", True)
         End Try
 
+    End Function
+
+    ''' <summary>
+    ''' The WMI connection to vComputer for port_add, port_delete, printer_rename and printer_delete;
+    ''' Nothing, with the message shown, when the computer cannot be reached.
+    ''' </summary>
+    Private Function wmi_service() As Object
+        Try
+            Return GetObject("winmgmts:\\" & vComputer)
+        Catch ex As Exception
+            status_fehler_show("Auf den Computer '" & vComputer & "' kann nicht zugegriffen werden (WMI).", True)
+            Return Nothing
+        End Try
     End Function
 
     Private Function wql_escape(xtext As String) As String

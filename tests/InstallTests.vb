@@ -35,6 +35,18 @@ Public Class InstallTests
     End Sub
 
     <Fact>
+    Public Sub Install_again_replaces_the_printer_and_keeps_the_existing_port()
+        Fields("IP_10.3.0.5", "10.3.0.5", "Vertrieb", "", "Alt Treiber", "")
+        Raise(f.Button2, "OnClick")
+        Fields("IP_10.3.0.5", "10.3.0.50", "Vertrieb", "", "Neu Treiber", "")
+        Raise(f.Button2, "OnClick")
+
+        Assert.Equal("", f.Status_Fehler.Text)
+        Assert.Equal("Neu Treiber", Printer_row("Vertrieb")("Drivername"))
+        Assert.Equal("10.3.0.5", Printer_row("Vertrieb")("IP"))
+    End Sub
+
+    <Fact>
     Public Sub Install_adds_the_driver_that_the_INF_file_names_and_stops_on_one_it_does_not()
         Dim inf As String = Path.Combine(Path.GetTempPath(), "treiber_" & Guid.NewGuid().ToString("N") & ".inf")
         File.WriteAllText(inf, "[Models]" & vbCrLf & """Laser 5000"" = LASER5000.GPD" & vbCrLf)
