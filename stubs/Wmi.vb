@@ -3,7 +3,7 @@
 ' Microsoft.VisualBasic's GetObject. It carries only the classes and members the program calls,
 ' late-bound, and keeps their state where Windows keeps it, in the registry that Mono emulates:
 ' printers, TCP/IP ports and drivers under HKLM, connections and the default printer under HKCU.
-' The spooler's state lives in memory. Only this machine is reachable ("." , localhost or its name).
+' The spooler's state lives in memory. Only this machine is reachable (".", localhost or its name).
 Imports System.IO
 Imports System.Text.RegularExpressions
 Imports Microsoft.Win32
@@ -39,7 +39,7 @@ Public Module Wmi
         Return New Exception("Nicht gefunden")
     End Function
 
-    ''' <summary>The value of a key whose name matches case-insensitively, as on Windows.</summary>
+    ''' <summary>The name of the key's value that matches xname case-insensitively, as on Windows.</summary>
     Friend Function Value_name(k As RegistryKey, xname As String) As String
         For Each n As String In k.GetValueNames()
             If LCase(n) = LCase(xname) Then Return n
