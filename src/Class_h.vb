@@ -37,10 +37,7 @@ Public Class Class_h
         Try
             If Not class_h_file.exists(xdatei) Then Exit Function
             For Each xline As String In File.ReadAllLines(xdatei, System.Text.Encoding.Default)
-                Dim p As Integer = InStr(xline, "=")
-                If p > 0 AndAlso LCase(Trim(Left(xline, p - 1))) = LCase(xkey) Then
-                    Return Mid(xline, p + 1)
-                End If
+                If ini_zeile_ist(xline, xkey) Then Return Mid(xline, InStr(xline, "=") + 1)
             Next
         Catch ex As Exception
             error_description = Err.Description
@@ -56,7 +53,7 @@ Public Class Class_h
             Dim xlines As New List(Of String)
             If class_h_file.exists(xdatei) Then xlines.AddRange(File.ReadAllLines(xdatei, System.Text.Encoding.Default))
 
-            Dim i As Integer = xlines.FindIndex(Function(xline) InStr(xline, "=") > 0 AndAlso LCase(Trim(Left(xline, InStr(xline, "=") - 1))) = LCase(xkey))
+            Dim i As Integer = xlines.FindIndex(Function(xline) ini_zeile_ist(xline, xkey))
             If i >= 0 Then
                 xlines(i) = xkey & "=" & xvalue
             Else
@@ -68,6 +65,12 @@ Public Class Class_h
         Catch ex As Exception
             error_description = Err.Description
         End Try
+    End Function
+
+    ' True when the line is "key=value" for this key; keys compare case-insensitively.
+    Private Shared Function ini_zeile_ist(xline As String, xkey As String) As Boolean
+        Dim p As Integer = InStr(xline, "=")
+        Return p > 0 AndAlso LCase(Trim(Left(xline, p - 1))) = LCase(xkey)
     End Function
 
     Public Shared Function instr_count(xtext As String, xsuch As String) As Integer
