@@ -100,9 +100,13 @@ Public Class Class_h_environment
         process_lists = Process.GetProcesses
 
         For i = 0 To process_lists.GetUpperBound(0)
-            If LCase(xprocess_name) = LCase(process_lists(i).ProcessName) Then
-                x_counter = x_counter + 1
-            End If
+            Try
+                If LCase(xprocess_name) = LCase(process_lists(i).ProcessName) Then
+                    x_counter = x_counter + 1
+                End If
+            Catch ex As Exception
+                ' Ein inzwischen beendeter Prozess hat keinen Namen mehr und wird übersprungen.
+            End Try
         Next i
 
         Return x_counter

@@ -360,6 +360,7 @@ Partial Class start
         '
         'Driver_inf
         '
+        Me.Driver_inf.Enabled = False
         Me.Driver_inf.Location = New System.Drawing.Point(130, 72)
         Me.Driver_inf.Name = "Driver_inf"
         Me.Driver_inf.Size = New System.Drawing.Size(520, 21)
@@ -368,6 +369,7 @@ Partial Class start
         'Driver_inf_btn
         '
         Me.Driver_inf_btn.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.Driver_inf_btn.Enabled = False
         Me.Driver_inf_btn.Image = Global.PrinterInstall.My.Resources.Resources.folder1
         Me.Driver_inf_btn.Location = New System.Drawing.Point(655, 70)
         Me.Driver_inf_btn.Name = "Driver_inf_btn"

@@ -125,7 +125,7 @@ Public Class start
 
     Private Sub UAC_btn_Click(sender As Object, e As EventArgs) Handles UAC_btn.Click
         Try
-            Dim psi As New ProcessStartInfo(Application.ExecutablePath, String.Join(" ", My.Application.CommandLineArgs))
+            Dim psi As New ProcessStartInfo(Application.ExecutablePath, String.Join(" ", My.Application.CommandLineArgs.Select(Function(x) """" & x & """")))
             psi.UseShellExecute = True
             psi.Verb = "runas"
             Process.Start(psi)

@@ -36,6 +36,37 @@ Public Class StartTests
     End Sub
 
     <Fact>
+    Public Sub Without_an_INI_the_INF_field_opens_only_while_its_box_is_ticked()
+        f = New start
+        Assert.True(start_01())
+        Assert.False(f.Driver_inf.Enabled)
+        Assert.False(f.Driver_inf_btn.Enabled)
+        f.driver_install.Checked = True
+        Assert.True(f.Driver_inf.Enabled And f.Driver_inf_btn.Enabled)
+        f.driver_install.Checked = False
+        Assert.False(f.Driver_inf.Enabled Or f.Driver_inf_btn.Enabled)
+    End Sub
+
+    <Fact>
+    Public Sub The_instance_check_skips_processes_that_end_while_it_counts()
+        Dim until As Date = Now.AddSeconds(3)
+        Dim spawner As Task = Task.Run(Sub()
+                                           Do While Now < until
+                                               Process.Start("sleep", "0.01")
+                                               Threading.Thread.Sleep(5)
+                                           Loop
+                                       End Sub)
+        Try
+            Do While Now < until
+                Assert.Equal(0, Class_h_environment.Process_is_running("keine_solche_anwendung"))
+            Loop
+        Finally
+            until = Now
+            spawner.Wait()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Silent_start_without_an_INI_ends_at_once()
         vsilent = True
         Try
