@@ -377,7 +377,7 @@ Module Allgemein
 
         toolTip1.SetToolTip(f.UAC_btn, "Als Administrator ausführen (Benutzerkontensteuerung)")
 
-        If vini_datei = "" Then
+        If Not class_h_file.exists(vini_datei) Then
             toolTip1.SetToolTip(f.Button_ini, "INI-Datei erstellen")
         Else
             toolTip1.SetToolTip(f.Button_ini, "INI-Datei neu erstellen")
@@ -503,7 +503,10 @@ Public Class Class_Allgemein
         path.AddArc(0, 0, dm, dm, 180, 90) '##############
 
         ' Everything outside the path is clipped from the form window.
+        Dim old_region As Region = f.Region
         f.Region = New Region(path)
+        If old_region IsNot Nothing Then old_region.Dispose()
+        path.Dispose()
 
         ' Anything painted WhiteSmoke becomes see-through, so the WhiteSmoke patches below cut the
         ' two free corners out of the shadow.
@@ -521,11 +524,13 @@ Public Class Class_Allgemein
         ' These rectangles reach past the form edge; only the part inside the region is drawn.
         r_form = New Rectangle(voffset_schatten, f.Height - voffset_schatten, f.Width, f.Height)
         Dim hgb As New Drawing2D.LinearGradientBrush(r_form, Color.DarkGray, Color.WhiteSmoke, Drawing2D.LinearGradientMode.Vertical)
-        e.Graphics.FillRectangle(Brushes.DarkGray, r_form)
+        e.Graphics.FillRectangle(hgb, r_form)
+        hgb.Dispose()
 
         r_form = New Rectangle(f.Width - voffset_schatten, voffset_schatten, f.Width, f.Height)
         Dim vgb As New Drawing2D.LinearGradientBrush(r_form, Color.DarkGray, Color.WhiteSmoke, Drawing2D.LinearGradientMode.Horizontal)
-        e.Graphics.FillRectangle(Brushes.DarkGray, r_form)
+        e.Graphics.FillRectangle(vgb, r_form)
+        vgb.Dispose()
 
     End Sub
 

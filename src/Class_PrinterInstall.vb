@@ -447,7 +447,7 @@ Public Class Class_PrinterInstall
             Dim dataview As DataView
             dataview = New DataView
             dataview.Table = dt_PrinterPort
-            dataview.RowFilter = "Printername ='" & xprinter & "'"
+            dataview.RowFilter = "Printername ='" & Replace(xprinter, "'", "''") & "'"
 
             If dataview.Count = 1 Then
                 f.Printer_port_old.Text = dataview.Item(0)("Port")
@@ -1490,7 +1490,7 @@ l_exit:
         Dim dataview As New DataView
         Try
             dataview.Table = dt_PrinterPort
-            dataview.RowFilter = "Printername ='" & xprintername & "'"
+            dataview.RowFilter = "Printername ='" & Replace(xprintername, "'", "''") & "'"
 
             If dataview.Count = 0 Then
                 status_fehler_show("Drucker '" & xprintername & "' nicht gefunden.", True)
@@ -1682,8 +1682,8 @@ l_exit:
 
                 ' Delete the specified printer connection.
 
-                objprml = oWMIservice.Get("Win32_Printer")
-                objprml.Delete_(xshare)
+                objprml = oWMIservice.Get("Win32_Printer.DeviceID='" & wql_escape(xshare) & "'")
+                objprml.Delete_()
                 Select Case lngReturn
                     Case 0
                         connection_delete = True

@@ -116,6 +116,14 @@ Public Class Wmi_Services
                 For Each n As String In Subkeys(Printers_key)
                     all.Add(Wmi_Printer.Load(n))
                 Next
+                ' A connection is the printer whose DeviceID is its share, \\server\printer.
+                Using k As RegistryKey = Registry.CurrentUser.OpenSubKey(Connections_key)
+                    If k IsNot Nothing Then
+                        For Each n As String In k.GetSubKeyNames()
+                            all.Add(New Wmi_Printer With {.DeviceID = Replace(n, ",", "\")})
+                        Next
+                    End If
+                End Using
             Case "win32_tcpipprinterport"
                 For Each n As String In Subkeys(Ports_key)
                     all.Add(Wmi_Port.Load(n))
@@ -176,12 +184,12 @@ Public Class Wmi_Printer
         End Using
     End Sub
 
-    ''' <summary>Without an argument the printer goes; with a share (\\server\printer) its connection.</summary>
-    Public Sub Delete_(Optional xshare As String = Nothing)
-        If xshare Is Nothing Then
-            Key_delete(Registry.LocalMachine, Key)
+    ''' <summary>The printer goes; for a connection (\\server\printer) the connection.</summary>
+    Public Sub Delete_(Optional iFlags As Integer = 0)
+        If Left(DeviceID, 2) = "\\" Then
+            Key_delete(Registry.CurrentUser, Connections_key & "\" & Replace(DeviceID, "\", ","))
         Else
-            Key_delete(Registry.CurrentUser, Connections_key & "\" & Replace(xshare, "\", ","))
+            Key_delete(Registry.LocalMachine, Key)
         End If
     End Sub
 

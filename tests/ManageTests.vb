@@ -22,6 +22,10 @@ Public Class ManageTests
 
         Assert.False(cl_PI.copy("Gibt es nicht", "Kopie", "", False))
         Assert.Equal("Drucker 'Gibt es nicht' nicht gefunden.", f.Status_Fehler.Text)
+
+        Printer_put("Bob's Drucker", "IP_10.5.0.2", "Labor Treiber")
+        cl_PI.read_printers()
+        Assert.True(cl_PI.copy("Bob's Drucker", "Bob's Kopie", "", False))
     End Sub
 
     <Fact>
@@ -91,7 +95,11 @@ Public Class ManageTests
     <Fact>
     Public Sub A_printer_moves_to_another_port_but_not_to_a_missing_one()
         Printer_put("Werkstatt", "IP_10.5.0.1", "Labor Treiber")
+        Printer_put("Bob's Werkstatt", "IP_10.5.0.2", "Labor Treiber")
         cl_PI.read_printers()
+        f.printer_port_change_cbo.SelectedValue = "bob's werkstatt"
+        cl_PI.printer_port_change_view()
+        Assert.Equal("IP_10.5.0.2", f.Printer_port_old.Text)
         Assert.True(cl_PI.set_port("Werkstatt", "IP_10.5.0.2"))
         cl_PI.read_printers()
         Assert.Equal("10.5.0.2", Printer_row("Werkstatt")("IP"))
