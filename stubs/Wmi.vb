@@ -56,8 +56,8 @@ Public Module Wmi
         hive.DeleteSubKeyTree(xpath)
     End Sub
 
-    Friend Function Subkeys(xpath As String) As String()
-        Dim k As RegistryKey = Registry.LocalMachine.OpenSubKey(xpath)
+    Friend Function Subkeys(hive As RegistryKey, xpath As String) As String()
+        Dim k As RegistryKey = hive.OpenSubKey(xpath)
         If k Is Nothing Then Return New String() {}
         Using k
             Return k.GetSubKeyNames()
@@ -113,19 +113,15 @@ Public Class Wmi_Services
         Dim all As New List(Of Object)
         Select Case LCase(xclass)
             Case "win32_printer"
-                For Each n As String In Subkeys(Printers_key)
+                For Each n As String In Subkeys(Registry.LocalMachine, Printers_key)
                     all.Add(Wmi_Printer.Load(n))
                 Next
                 ' A connection is the printer whose DeviceID is its share, \\server\printer.
-                Using k As RegistryKey = Registry.CurrentUser.OpenSubKey(Connections_key)
-                    If k IsNot Nothing Then
-                        For Each n As String In k.GetSubKeyNames()
-                            all.Add(New Wmi_Printer With {.DeviceID = Replace(n, ",", "\")})
-                        Next
-                    End If
-                End Using
+                For Each n As String In Subkeys(Registry.CurrentUser, Connections_key)
+                    all.Add(New Wmi_Printer With {.DeviceID = Replace(n, ",", "\")})
+                Next
             Case "win32_tcpipprinterport"
-                For Each n As String In Subkeys(Ports_key)
+                For Each n As String In Subkeys(Registry.LocalMachine, Ports_key)
                     all.Add(Wmi_Port.Load(n))
                 Next
             Case "win32_service"
