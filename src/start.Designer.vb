@@ -432,6 +432,7 @@ Partial Class start
         Me.Button_ini.Name = "Button_ini"
         Me.Button_ini.Size = New System.Drawing.Size(37, 26)
         Me.Button_ini.TabIndex = 17
+        Me.Button_ini.Visible = False
         Me.Button_ini.UseVisualStyleBackColor = True
         '
         'Label_INI
@@ -441,6 +442,7 @@ Partial Class start
         Me.Label_INI.Size = New System.Drawing.Size(200, 18)
         Me.Label_INI.TabIndex = 18
         Me.Label_INI.Text = "INI-Datei neu erstellen"
+        Me.Label_INI.Visible = False
         '
         'Label6
         '
