@@ -110,10 +110,10 @@ Public Class Class_PrinterInstall
                 End Try
 
                 Try
-                    ' -2147483646 is the StdRegProv value for HKEY_LOCAL_MACHINE, the same hive
+                    ' RegistryHive.LocalMachine (-2147483646) is StdRegProv's HKEY_LOCAL_MACHINE, the same hive
                     ' the local branch opens. If the key cannot be enumerated, the loop fails and
                     ' the empty catch leaves the printer list empty or partial.
-                    oReg.EnumKey(-2147483646, vKey, response)
+                    oReg.EnumKey(RegistryHive.LocalMachine, vKey, response)
 
                     For Each item In response
 
@@ -140,9 +140,9 @@ Public Class Class_PrinterInstall
 
                             dr = dt_PrinterPort.NewRow
                             dr("Printername") = item
-                            oReg.GetStringValue(-2147483646, vKey & "\" & item, "Port", aValues)
+                            oReg.GetStringValue(RegistryHive.LocalMachine, vKey & "\" & item, "Port", aValues)
                             dr("Port") = aValues
-                            oReg.GetStringValue(-2147483646, vKey & "\" & item, "Printer Driver", aValues)
+                            oReg.GetStringValue(RegistryHive.LocalMachine, vKey & "\" & item, "Printer Driver", aValues)
                             dr("Drivername") = aValues
                             dt_PrinterPort.Rows.Add(dr)
                         End If
@@ -205,7 +205,7 @@ Public Class Class_PrinterInstall
                 End Try
 
                 Try
-                    oReg.EnumKey(-2147483646, vKey, response)
+                    oReg.EnumKey(RegistryHive.LocalMachine, vKey, response)
 
                     For Each item In response
                         i = i + 1
@@ -220,7 +220,7 @@ Public Class Class_PrinterInstall
 
                             drv = dt_PrinterPort_Ports.NewRow
                             drv("Port") = itemP
-                            oReg.GetStringValue(-2147483646, vKey & "\" & itemP, "HostName", aValues)
+                            oReg.GetStringValue(RegistryHive.LocalMachine, vKey & "\" & itemP, "HostName", aValues)
                             drv("IP") = aValues
                             dt_PrinterPort_Ports.Rows.Add(drv)
 
@@ -892,7 +892,7 @@ l_exit:
 
             'Bisherige IP
             Try
-                oReg.GetStringValue(-2147483646, vKey & "\" & xport, "Hostname", response)
+                oReg.GetStringValue(RegistryHive.LocalMachine, vKey & "\" & xport, "Hostname", response)
                 aValues = response
                 If aValues = "" Then
                     xip_old = "Die bisherige IP-Adresse beim Port '" & xport & "' konnte nicht ermittelt werden."
@@ -912,7 +912,7 @@ l_exit:
 
             'Setze IP
             Try
-                oReg.SetStringValue(-2147483646, vKey & "\" & xport, "Hostname", xip_new)
+                oReg.SetStringValue(RegistryHive.LocalMachine, vKey & "\" & xport, "Hostname", xip_new)
             Catch ex As Exception
                 xip_old = "Die IP-Adresse beim Port '" & xport & "' konnte nicht gesetzt werden (Registry Write: " & Err.Description & ")."
                 status_fehler_show(xip_old, True)
@@ -923,7 +923,7 @@ l_exit:
             Try
                 Dim aValueOld As String
                 aValueOld = ""
-                oReg.GetStringValue(-2147483646, vKey & "\" & xport, "Hostname", response)
+                oReg.GetStringValue(RegistryHive.LocalMachine, vKey & "\" & xport, "Hostname", response)
                 aValueOld = response
                 ' The read-back is compared with the intended value. When they differ and the
                 ' process is not elevated, the message adds the administrator hint.
@@ -998,7 +998,7 @@ l_exit:
 
             'Bisheriges Port
             Try
-                oReg.GetStringValue(-2147483646, vKey & "\" & xprintername, "Port", response)
+                oReg.GetStringValue(RegistryHive.LocalMachine, vKey & "\" & xprintername, "Port", response)
                 aValues = response
                 If aValues = "" Then
                     xport_old = "Das bisherige Port des Druckers '" & xprintername & "' konnte nicht ermittelt werden."
@@ -1018,7 +1018,7 @@ l_exit:
 
             'Setze Port
             Try
-                oReg.SetStringValue(-2147483646, vKey & "\" & xprintername, "Port", xPort_new)
+                oReg.SetStringValue(RegistryHive.LocalMachine, vKey & "\" & xprintername, "Port", xPort_new)
             Catch ex As Exception
                 xport_old = "Das Port '" & xPort_new & "' konnte beim Drucker '" & xprintername & "' nicht gesetzt werden (Registry Write: " & Err.Description & ")."
                 status_fehler_show(xport_old, True)
@@ -1029,7 +1029,7 @@ l_exit:
             Try
                 Dim aValueOld As String
                 aValueOld = ""
-                oReg.GetStringValue(-2147483646, vKey & "\" & xprintername, "Port", response)
+                oReg.GetStringValue(RegistryHive.LocalMachine, vKey & "\" & xprintername, "Port", response)
                 aValueOld = response
                 If Not aValueOld = xPort_new Then
                     xport_old = "Das Port '" & xPort_new & "' konnte beim Drucker '" & xprintername & "' nicht gesetzt werden (Registry Verify: Port=" & aValueOld & ")."
