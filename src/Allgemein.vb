@@ -134,7 +134,7 @@ Module Allgemein
         End If
 
         '-----Sind die benötigten Dateien vorhanden ?-------
-        Dim v As String
+        Dim vview As String
 
 
         vsqldatei = ""
@@ -158,9 +158,9 @@ Module Allgemein
             vDriver_inf = Class_h.ini_einlesen(vini_datei, "INF")
             vDriver_name = Class_h.ini_einlesen(vini_datei, "Drivername")
             ' The value is lowercased, so "Copy" or "COPY" also opens the copy tab.
-            v = LCase(Class_h.ini_einlesen(vini_datei, "View"))
+            vview = LCase(Class_h.ini_einlesen(vini_datei, "View"))
 
-            If v = "copy" Then
+            If vview = "copy" Then
                 f.TabControl1.SelectedTab = f.TabPage2
             End If
             f.PortIP.Text = vPortIP
@@ -540,14 +540,14 @@ Public Class Class_Allgemein
     ''' </summary>
     Public Function gridview_get_columname(xdatagridview As DataGridView, xcolumn As Integer) As String
         '******************************************************************************************
-        Dim vcaption As String = ""
+        Dim vcolumnname As String = ""
 
         Try
-            vcaption = xdatagridview.Columns(xcolumn).Name
+            vcolumnname = xdatagridview.Columns(xcolumn).Name
         Catch ex As Exception
 
         End Try
-        gridview_get_columname = vcaption
+        gridview_get_columname = vcolumnname
 
     End Function
 

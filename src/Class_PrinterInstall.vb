@@ -67,9 +67,9 @@ Public Class Class_PrinterInstall
                             item = ""
                         End If
 
-                        Dim vLast As String
-                        vLast = "An OneNote "
-                        If Left(item, Len(vLast)) = vLast Then
+                        Dim vPrefix As String
+                        vPrefix = "An OneNote "
+                        If Left(item, Len(vPrefix)) = vPrefix Then
                             item = ""
                         End If
 
@@ -127,9 +127,9 @@ Public Class Class_PrinterInstall
                             item = ""
                         End If
 
-                        Dim vLast As String
-                        vLast = "An OneNote "
-                        If Left(item, Len(vLast)) = vLast Then
+                        Dim vPrefix As String
+                        vPrefix = "An OneNote "
+                        If Left(item, Len(vPrefix)) = vPrefix Then
                             item = ""
                         End If
 
@@ -730,18 +730,18 @@ l_exit:
     ''' overwritten rather than kept.
     ''' </summary>
     Public Function ini_write() As Boolean
-        Dim ini_write_vbcancel As Integer
+        Dim ini_write_answer As Integer
         Dim ini_write_update As Boolean = False
 
         If class_h_file.exists(vini_datei) Then
-            ini_write_vbcancel = MsgBox("Soll die INI-Datei wirklich neu erstellt werden?", vbYesNo + vbQuestion + vbDefaultButton2, vcaption)
+            ini_write_answer = MsgBox("Soll die INI-Datei wirklich neu erstellt werden?", vbYesNo + vbQuestion + vbDefaultButton2, vcaption)
             ini_write_update = True
         Else
-            ini_write_vbcancel = MsgBox("Soll die INI-Datei erstellt werden?", vbYesNo + vbQuestion + vbDefaultButton2, vcaption)
+            ini_write_answer = MsgBox("Soll die INI-Datei erstellt werden?", vbYesNo + vbQuestion + vbDefaultButton2, vcaption)
         End If
 
         ' With vbYesNo, any answer other than No means Yes.
-        If Not ini_write_vbcancel = vbNo Then
+        If Not ini_write_answer = vbNo Then
 
             status_show("INI-Datei neu erstellen ...", False)
             status_fehler_show("Einstellungen prüfen ...", True)
@@ -858,7 +858,7 @@ l_exit:
     Public Function set_IP(xport As String, xip_new As String)
         set_IP = False
 
-        Dim xip_old As String = ""
+        Dim errmsg As String = ""
 
         status_show("IP ändern ...", False)
 
@@ -879,34 +879,34 @@ l_exit:
             dataview.Table = dt_PrinterPort_Ports
             dataview.RowFilter = "Port='" & xport & "'"
             If dataview.Count = 0 Then
-                xip_old = "Das Port '" & xport & "' ist nicht vorhanden."
-                status_fehler_show(xip_old, True)
+                errmsg = "Das Port '" & xport & "' ist nicht vorhanden."
+                status_fehler_show(errmsg, True)
                 GoTo l_exit
             End If
 
 
             Dim vKey As String = "SYSTEM\CurrentControlSet\Control\Print\Monitors\Standard TCP/IP Port\Ports"
 
-            Dim aValues As String
-            aValues = ""
+            Dim aValueOld As String
+            aValueOld = ""
 
             'Bisherige IP
             Try
                 oReg.GetStringValue(RegistryHive.LocalMachine, vKey & "\" & xport, "Hostname", response)
-                aValues = response
-                If aValues = "" Then
-                    xip_old = "Die bisherige IP-Adresse beim Port '" & xport & "' konnte nicht ermittelt werden."
-                    status_fehler_show(xip_old, True)
+                aValueOld = response
+                If aValueOld = "" Then
+                    errmsg = "Die bisherige IP-Adresse beim Port '" & xport & "' konnte nicht ermittelt werden."
+                    status_fehler_show(errmsg, True)
                     GoTo l_exit
                 End If
-                If aValues = xip_new Then
-                    xip_old = "Das Port '" & xport & "' hat bereits die IP-Adresse '" & aValues & "' zugeordnet."
-                    status_fehler_show(xip_old, True)
+                If aValueOld = xip_new Then
+                    errmsg = "Das Port '" & xport & "' hat bereits die IP-Adresse '" & aValueOld & "' zugeordnet."
+                    status_fehler_show(errmsg, True)
                     GoTo l_exit
                 End If
             Catch ex As Exception
-                xip_old = "Die bisherige IP-Adresse beim Port '" & xport & "' konnte nicht ermittelt werden (" & Err.Description & ")."
-                status_fehler_show(xip_old, True)
+                errmsg = "Die bisherige IP-Adresse beim Port '" & xport & "' konnte nicht ermittelt werden (" & Err.Description & ")."
+                status_fehler_show(errmsg, True)
                 GoTo l_exit
             End Try
 
@@ -914,30 +914,30 @@ l_exit:
             Try
                 oReg.SetStringValue(RegistryHive.LocalMachine, vKey & "\" & xport, "Hostname", xip_new)
             Catch ex As Exception
-                xip_old = "Die IP-Adresse beim Port '" & xport & "' konnte nicht gesetzt werden (Registry Write: " & Err.Description & ")."
-                status_fehler_show(xip_old, True)
+                errmsg = "Die IP-Adresse beim Port '" & xport & "' konnte nicht gesetzt werden (Registry Write: " & Err.Description & ")."
+                status_fehler_show(errmsg, True)
                 GoTo l_exit
             End Try
 
             'Check
             Try
-                Dim aValueOld As String
-                aValueOld = ""
+                Dim aValueCheck As String
+                aValueCheck = ""
                 oReg.GetStringValue(RegistryHive.LocalMachine, vKey & "\" & xport, "Hostname", response)
-                aValueOld = response
+                aValueCheck = response
                 ' The read-back is compared with the intended value. When they differ and the
                 ' process is not elevated, the message adds the administrator hint.
-                If Not aValueOld = xip_new Then
-                    xip_old = "Die IP-Adresse beim Port '" & xport & "' konnte nicht gesetzt werden (Registry Verify: IP=" & aValueOld & ")."
+                If Not aValueCheck = xip_new Then
+                    errmsg = "Die IP-Adresse beim Port '" & xport & "' konnte nicht gesetzt werden (Registry Verify: IP=" & aValueCheck & ")."
                     If Class_h_environment.isAdmin() = False Then
-                        xip_old = xip_old & vbNewLine & "Administratorrechte (Benutzerkontensteuerung) notwendig."
+                        errmsg = errmsg & vbNewLine & "Administratorrechte (Benutzerkontensteuerung) notwendig."
                     End If
-                    status_fehler_show(xip_old, True)
+                    status_fehler_show(errmsg, True)
                     GoTo l_exit
                 End If
             Catch ex As Exception
-                xip_old = "Die IP-Adresse beim Port '" & xport & "' konnte nicht gesetzt werden (Registry Verify: " & Err.Description & ")."
-                status_fehler_show(xip_old, True)
+                errmsg = "Die IP-Adresse beim Port '" & xport & "' konnte nicht gesetzt werden (Registry Verify: " & Err.Description & ")."
+                status_fehler_show(errmsg, True)
                 GoTo l_exit
             End Try
 
@@ -960,7 +960,7 @@ l_exit:
     Public Function set_port(xprintername As String, xPort_new As String) As Boolean
         set_port = False
 
-        Dim xport_old As String = ""
+        Dim errmsg As String = ""
 
         status_show("Port ändern ...", False)
 
@@ -973,8 +973,8 @@ l_exit:
             ' a standard TCP/IP port.
             dataview.RowFilter = "Port='" & xPort_new & "'"
             If dataview.Count = 0 Then
-                xport_old = "Das Port '" & xPort_new & "' ist nicht vorhanden."
-                status_fehler_show(xport_old, True)
+                errmsg = "Das Port '" & xPort_new & "' ist nicht vorhanden."
+                status_fehler_show(errmsg, True)
                 GoTo l_exit
             End If
 
@@ -993,26 +993,26 @@ l_exit:
                 Exit Function
             End Try
 
-            Dim aValues As String
-            aValues = ""
+            Dim aValueOld As String
+            aValueOld = ""
 
             'Bisheriges Port
             Try
                 oReg.GetStringValue(RegistryHive.LocalMachine, vKey & "\" & xprintername, "Port", response)
-                aValues = response
-                If aValues = "" Then
-                    xport_old = "Das bisherige Port des Druckers '" & xprintername & "' konnte nicht ermittelt werden."
-                    status_fehler_show(xport_old, True)
+                aValueOld = response
+                If aValueOld = "" Then
+                    errmsg = "Das bisherige Port des Druckers '" & xprintername & "' konnte nicht ermittelt werden."
+                    status_fehler_show(errmsg, True)
                     GoTo l_exit
                 End If
-                If aValues = xPort_new Then
-                    xport_old = "Dem Drucker '" & xprintername & "' ist bereits das Port '" & xPort_new & "' zugewiesen."
-                    status_fehler_show(xport_old, True)
+                If aValueOld = xPort_new Then
+                    errmsg = "Dem Drucker '" & xprintername & "' ist bereits das Port '" & xPort_new & "' zugewiesen."
+                    status_fehler_show(errmsg, True)
                     GoTo l_exit
                 End If
             Catch ex As Exception
-                xport_old = "Das bisherige Port des Druckers Port '" & xprintername & "' konnte nicht ermittelt werden (" & Err.Description & ")."
-                status_fehler_show(xport_old, True)
+                errmsg = "Das bisherige Port des Druckers Port '" & xprintername & "' konnte nicht ermittelt werden (" & Err.Description & ")."
+                status_fehler_show(errmsg, True)
                 GoTo l_exit
             End Try
 
@@ -1020,28 +1020,28 @@ l_exit:
             Try
                 oReg.SetStringValue(RegistryHive.LocalMachine, vKey & "\" & xprintername, "Port", xPort_new)
             Catch ex As Exception
-                xport_old = "Das Port '" & xPort_new & "' konnte beim Drucker '" & xprintername & "' nicht gesetzt werden (Registry Write: " & Err.Description & ")."
-                status_fehler_show(xport_old, True)
+                errmsg = "Das Port '" & xPort_new & "' konnte beim Drucker '" & xprintername & "' nicht gesetzt werden (Registry Write: " & Err.Description & ")."
+                status_fehler_show(errmsg, True)
                 GoTo l_exit
             End Try
 
             'Check
             Try
-                Dim aValueOld As String
-                aValueOld = ""
+                Dim aValueCheck As String
+                aValueCheck = ""
                 oReg.GetStringValue(RegistryHive.LocalMachine, vKey & "\" & xprintername, "Port", response)
-                aValueOld = response
-                If Not aValueOld = xPort_new Then
-                    xport_old = "Das Port '" & xPort_new & "' konnte beim Drucker '" & xprintername & "' nicht gesetzt werden (Registry Verify: Port=" & aValueOld & ")."
+                aValueCheck = response
+                If Not aValueCheck = xPort_new Then
+                    errmsg = "Das Port '" & xPort_new & "' konnte beim Drucker '" & xprintername & "' nicht gesetzt werden (Registry Verify: Port=" & aValueCheck & ")."
                     If Class_h_environment.isAdmin() = False Then
-                        xport_old = xport_old & vbNewLine & "Administratorrechte (Benutzerkontensteuerung) notwendig."
+                        errmsg = errmsg & vbNewLine & "Administratorrechte (Benutzerkontensteuerung) notwendig."
                     End If
-                    status_fehler_show(xport_old, True)
+                    status_fehler_show(errmsg, True)
                     GoTo l_exit
                 End If
             Catch ex As Exception
-                xport_old = "Das Port '" & xPort_new & "' konnte beim Drucker '" & xprintername & "' nicht gesetzt werden (Registry Verify: " & Err.Description & ")."
-                status_fehler_show(xport_old, True)
+                errmsg = "Das Port '" & xPort_new & "' konnte beim Drucker '" & xprintername & "' nicht gesetzt werden (Registry Verify: " & Err.Description & ")."
+                status_fehler_show(errmsg, True)
                 GoTo l_exit
             End Try
 

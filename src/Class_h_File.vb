@@ -77,8 +77,8 @@ Public Class class_h_file
 
     Public Function size_get(xdatei As String) As Long
         Try
-            Dim fileReader As New System.IO.FileInfo(xdatei)
-            Return fileReader.Length
+            Dim xfile_info As New System.IO.FileInfo(xdatei)
+            Return xfile_info.Length
         Catch ex As Exception
             ' Missing or unreadable files count as 0 bytes.
             Return 0
