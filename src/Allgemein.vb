@@ -229,7 +229,7 @@ Module Allgemein
 
         ' One DataColumn can belong to only one table, so each column below gets a fresh instance;
         ' reusing one would throw on the second Columns.Add.
-        Dim column As DataColumn = New DataColumn()
+        Dim column As DataColumn
 
 
         ' The columns are added once per run. A second call would add duplicate column names, and
@@ -411,7 +411,7 @@ Module Allgemein
         ' This runs before the lookups below, which read dt_PrinterPort_Ports.
         cl_PI.read_printers()
 
-        Dim dv As New DataView
+        Dim dv As DataView
 
         ' The lookups run only when the INI gives exactly one of port name and IP; the missing
         ' value is taken from an existing port.

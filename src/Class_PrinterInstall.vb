@@ -93,8 +93,6 @@ Public Class Class_PrinterInstall
 
             End If
 
-            i = 0
-
             If vComputer <> "." Then
 
                 'Remote
@@ -116,9 +114,6 @@ Public Class Class_PrinterInstall
                     oReg.EnumKey(RegistryHive.LocalMachine, vKey, response)
 
                     For Each item In response
-
-                        i = i + 1
-                        item = CStr(item)
 
                         If item = "Adobe PDF" OrElse
                             item = "Microsoft XPS Document Writer" OrElse
@@ -171,11 +166,6 @@ Public Class Class_PrinterInstall
 
                         If itemP <> "" Then
 
-                            Dim dataview As DataView
-                            dataview = New DataView
-                            dataview.Table = dt_PrinterPort
-                            dataview.RowFilter = "Port='" & itemP & "'"
-
                             drv = dt_PrinterPort_Ports.NewRow
                             drv("Port") = itemP
                             ' The port's HostName fills the IP column. A port without one gets the
@@ -208,15 +198,9 @@ Public Class Class_PrinterInstall
                     oReg.EnumKey(RegistryHive.LocalMachine, vKey, response)
 
                     For Each item In response
-                        i = i + 1
-                        itemP = CStr(item)
+                        itemP = item
 
                         If Not itemP = "" Then
-
-                            Dim dataview As DataView
-                            dataview = New DataView
-                            dataview.Table = dt_PrinterPort
-                            dataview.RowFilter = "Port='" & itemP & "'"
 
                             drv = dt_PrinterPort_Ports.NewRow
                             drv("Port") = itemP
@@ -300,10 +284,9 @@ Public Class Class_PrinterInstall
         End With
 
 
-        Dim dt_printer_rename_cbo As New DataTable
         ' Each combo gets its own copy of the table. Combos bound to the same DataTable on one
         ' form share a CurrencyManager, so choosing in one would move the selection in the others.
-        dt_printer_rename_cbo = dt_combo_Printer.Copy
+        Dim dt_printer_rename_cbo As DataTable = dt_combo_Printer.Copy
         With f.printers_rename_cbo
             .DataSource = dt_printer_rename_cbo
             .ValueMember = "Printername"
@@ -316,8 +299,7 @@ Public Class Class_PrinterInstall
         End With
 
 
-        Dim dt_printer_port_change_cbo As New DataTable
-        dt_printer_port_change_cbo = dt_combo_Printer.Copy
+        Dim dt_printer_port_change_cbo As DataTable = dt_combo_Printer.Copy
         With f.printer_port_change_cbo
             .DataSource = dt_printer_port_change_cbo
             .ValueMember = "Printername"
@@ -375,8 +357,7 @@ Public Class Class_PrinterInstall
         End With
 
 
-        Dim dt_port_new_cbo As New DataTable
-        dt_port_new_cbo = dt_combo_Port.Copy
+        Dim dt_port_new_cbo As DataTable = dt_combo_Port.Copy
         With f.Printer_Port_new_cbo
             .DataSource = dt_port_new_cbo
             .ValueMember = "Port"
@@ -388,8 +369,7 @@ Public Class Class_PrinterInstall
             .AutoCompleteSource = AutoCompleteSource.ListItems
         End With
 
-        Dim dt_port_cbo As New DataTable
-        dt_port_cbo = dt_combo_Port.Copy
+        Dim dt_port_cbo As DataTable = dt_combo_Port.Copy
         With f.Port_cbo
             .DataSource = dt_port_cbo
             .ValueMember = "Port"
@@ -1186,8 +1166,6 @@ l_exit:
         status_show("", False)
         status_fehler_show("", True)
 
-        Dim process As New Process
-
         Dim errmsg As String
 
         Dim dataview As DataView
@@ -1197,17 +1175,7 @@ l_exit:
         ' is reused as it is, and its address is not compared with vPortIP.
         dataview.RowFilter = "Port ='" & vPortName & "'"
 
-        'PRINTUI Standardport
-        Dim CommandPortUI As String
-        CommandPortUI = Class_h_environment.specialfolder_system32()
-
-        Dim CommandArgumentsPortUI As String
-        CommandArgumentsPortUI = ""
-        If vComputer <> "." Then
-            CommandArgumentsPortUI = " -s " & vComputer
-        End If
-
-        Dim oWMIservice As Object, oParams As Object
+        Dim oWMIservice As Object
         Dim restempl As Object, objprml As Object
         Dim lngReturn As Integer
 
@@ -1258,12 +1226,6 @@ l_exit:
             If f.driver_install.Checked Then
 
                 status_show("Treiber installieren ...", False)
-
-                Dim vText_computer As String
-                vText_computer = vComputer
-                If Not vComputer = "." Then
-                    vText_computer = " am Computer '" & vComputer & "' "
-                End If
 
                 'https://docs.microsoft.com/en-us/windows/win32/printdocs/addprinterdriver
 
@@ -1481,9 +1443,6 @@ l_exit:
         status_show("", False)
         status_fehler_show("", True)
 
-        Dim process As New Process
-
-        Dim errmsg As String
         Dim xdrivername As String
         Dim xportname As String
 
@@ -1505,7 +1464,7 @@ l_exit:
             GoTo l_exit
         End Try
 
-        Dim oWMIservice As Object, oParams As Object
+        Dim oWMIservice As Object
         Dim restempl As Object, objprml As Object
 
         Try
@@ -1520,9 +1479,6 @@ l_exit:
         End Try
 
         Try
-
-            Dim CommandArguments As String
-            CommandArguments = Class_h_environment.specialfolder_system32()
 
             'Printer kopieren ***********************************************************************
 
@@ -1601,8 +1557,8 @@ l_exit:
 
         Try
 
-            Dim oWMIservice As Object, oParams As Object
-            Dim restempl As Object, objprml As Object
+            Dim oWMIservice As Object
+            Dim objprml As Object
 
             Try
                 oWMIservice = GetObject("winmgmts:\\" & vComputer)
@@ -1662,8 +1618,8 @@ l_exit:
 
         Try
 
-            Dim oWMIservice As Object, oParams As Object
-            Dim restempl As Object, objprml As Object
+            Dim oWMIservice As Object
+            Dim objprml As Object
 
             Try
                 oWMIservice = GetObject("winmgmts:\\" & vComputer)
