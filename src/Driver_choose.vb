@@ -12,10 +12,6 @@ Public Class Driver_choose
             Exit Sub
         End If
 
-        Select Case Me.Tag
-            Case Else
-        End Select
-
         Dim objClass As New Class_PrinterInstall
         objClass.driver_cbo_view()
 

@@ -11,10 +11,6 @@ Public Class Port_choose
             Exit Sub
         End If
 
-        Select Case Me.Tag
-            Case Else
-        End Select
-
         Dim objClass As New Class_PrinterInstall
         objClass.port_cbo_view()
 
