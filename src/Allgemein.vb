@@ -286,7 +286,7 @@ Module Allgemein
             dt_PrinterPort_Ports.Columns.Add(column)
 
 
-            'NEU :-----ComboBox Port ------------
+            '-----ComboBox Port ------------
             dt_combo_Port.TableName = "Combo_Ports"
             column = New DataColumn()
             column.ColumnName = "Port"
@@ -297,7 +297,7 @@ Module Allgemein
             column.DataType = Type.GetType("System.String")
             dt_combo_Port.Columns.Add(column)
 
-            'NEU :-----ComboBox Printer----------
+            '-----ComboBox Printer----------
             dt_combo_Printer.TableName = "Combo_Printer"
             column = New DataColumn()
             column.ColumnName = "Printername"
@@ -318,7 +318,7 @@ Module Allgemein
             column.DataType = Type.GetType("System.String")
             dt_combo_Printers_all.Columns.Add(column)
 
-            'NEU :-----ComboBox Treiber----------
+            '-----ComboBox Treiber----------
             dt_combo_Driver.TableName = "Combo_Drivr"
             column = New DataColumn()
             column.ColumnName = "Drivername"
